@@ -37,6 +37,7 @@ Public Class Form1
         ParseFile()
         UpdateListBox1()
         UpdateListBox2()
+        _timer2.Interval = typeDelay
         AddHandler _timer2.Tick, AddressOf Timer2_tick
     End Sub
     Private Sub Timer2_tick(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -63,10 +64,10 @@ Public Class Form1
         End If
 
         ' Regex.Split keeps the captured header names in its result, so odd indexes are category
-        ' names and even indexes are the text after each header. A header needs a line break
-        ' before it, and element 0 is the text before the first header, which is skipped. Example:
+        ' names and even indexes are the text after each header. A header starts the file or a
+        ' line, and element 0 is the text before the first header, which is skipped. Example:
         ' "x\n===A===\na\n---\nb" gives ["x", "A", "a\n---\nb"].
-        Dim splitArray As String() = Regex.Split(fileContents.ToString(), "\r?\n===([^=]+)===\r?\n(?:\r?\n)*")
+        Dim splitArray As String() = Regex.Split(fileContents.ToString(), "(?:^|\r?\n)===([^=]+)===\r?\n(?:\r?\n)*")
 
         ' With one capture group the split always returns an odd number of elements, so i + 1
         ' never runs past the end.
@@ -84,10 +85,9 @@ Public Class Form1
                 ' Whitespace-only snippets are dropped, so every stored Snippet is non-empty after
                 ' Trim.
                 If Not String.IsNullOrWhiteSpace(snippet) Then
-                    ' Name is the text before the first carriage return. A snippet whose lines end
-                    ' in a bare line feed has none, so its whole text becomes the name.
+                    ' Name is the text before the first line break, CR or LF.
                     Dim quick As New Quick() With {
-                        .Name = snippet.Split(ControlChars.Cr)(0).Trim(),
+                        .Name = snippet.Split(ControlChars.Cr, ControlChars.Lf)(0).Trim(),
                         .Snippet = snippet.Trim()
                         }
                     quickList.Add(quick)
@@ -120,6 +120,7 @@ Public Class Form1
         If ListBox1.SelectedIndex >= 0 Then
             Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
             Dim snippets As List(Of Quick) = categories(selectedCategory)
+            lb2 = snippets
 
             For Each quick In snippets
                 ListBox2.Items.Add(quick.Name)
@@ -143,10 +144,7 @@ Public Class Form1
     End Sub
     Private Sub ListBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListBox2.SelectedIndexChanged
         If ListBox2.SelectedIndex >= 0 AndAlso ListBox1.SelectedIndex >= 0 Then
-            Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
-            Dim snippets = categories(selectedCategory)
-
-            UpdateRichTextBox2(snippets(ListBox2.SelectedIndex).Snippet)
+            UpdateRichTextBox2(lb2(ListBox2.SelectedIndex).Snippet)
 
         Else
             UpdateRichTextBox2("")
@@ -188,7 +186,8 @@ Public Class Form1
         ' Clear existing items in ListBox2
         ListBox2.Items.Clear()
 
-        ' This needs a selected category, because SelectedItem is used without a check.
+        ' With no category selected, the snippet list and the preview stay empty.
+        If ListBox1.SelectedIndex < 0 Then Return
         Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
         Dim snippets As List(Of Quick) = categories(selectedCategory)
 
@@ -200,6 +199,7 @@ Public Class Form1
             filteredSnippets = snippets.Where(Function(q) LCase(q.Name).Contains(LCase(searchText))).ToList()
         End If
 
+        lb2 = filteredSnippets
         For Each quick In filteredSnippets
             ListBox2.Items.Add(quick.Name)
         Next
@@ -252,7 +252,7 @@ Public Class Form1
                 UpdateListBox2()
 
                 If ListBox1.SelectedIndex >= 0 Then
-                    RichTextBox1.Text = lb1(ListBox1.SelectedIndex)
+                    RichTextBox1.Text = ListBox1.SelectedItem.ToString()
                 Else
                     RichTextBox1.Text = ""
                 End If
@@ -279,15 +279,9 @@ Public Class Form1
 
                 ListBox2.SelectedIndex = currentIndex
 
-                Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
-                Dim snippets As List(Of Quick) = categories(selectedCategory)
-
-                ' The filter is rebuilt from the current text so the preview follows the visible
-                ' list. Contains("") is true, so empty text keeps every snippet.
-                Dim filteredSnippets = snippets.Where(Function(q) LCase(q.Name).Contains(LCase(TextBox2.Text))).ToList()
-
-                If currentIndex >= 0 AndAlso currentIndex < filteredSnippets.Count Then
-                    UpdateRichTextBox2(filteredSnippets(currentIndex).Snippet)
+                ' lb2 is the list that ListBox2 shows, so the preview follows the visible list.
+                If currentIndex >= 0 AndAlso currentIndex < lb2.Count Then
+                    UpdateRichTextBox2(lb2(currentIndex).Snippet)
                 Else
                     UpdateRichTextBox2("")
                 End If
@@ -301,12 +295,8 @@ Public Class Form1
             Dim selectedSnippet As String = String.Empty
 
             If ListBox1.SelectedIndex >= 0 AndAlso ListBox2.SelectedIndex >= 0 Then
-                ' Get the selected category and snippets
-                Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
-                Dim snippets As List(Of Quick) = categories(selectedCategory)
-
-                If ListBox2.SelectedIndex < snippets.Count Then
-                    selectedSnippet = snippets(ListBox2.SelectedIndex).Snippet
+                If ListBox2.SelectedIndex < lb2.Count Then
+                    selectedSnippet = lb2(ListBox2.SelectedIndex).Snippet
                 End If
             End If
 
@@ -340,16 +330,15 @@ Public Class Form1
         If e.KeyCode = Keys.Enter Then
             ' Check if an item is selected
             If ListBox2.SelectedIndex >= 0 AndAlso ListBox1.SelectedIndex >= 0 Then
-                Dim snippets As List(Of Quick) = categories(ListBox1.SelectedItem.ToString())
-                If ListBox2.SelectedIndex < snippets.Count Then
+                If ListBox2.SelectedIndex < lb2.Count Then
                     ' Clipboard.SetText rejects an empty string. Stored snippets are never empty.
-                    Clipboard.SetText(snippets(ListBox2.SelectedIndex).Snippet)
+                    Clipboard.SetText(lb2(ListBox2.SelectedIndex).Snippet)
                 End If
             End If
         End If
     End Sub
     Function escRegex(pattern As String) As String
-        Return Regex.Replace(pattern, "/([\(\)\[\]\-\+\*\^\$\.\{\}\/\\\\])/", "\\\\$1")
+        Return Regex.Replace(pattern, "([\(\)\[\]\-\+\*\^\$\.\{\}\/\\\\])", "\$1")
     End Function
 End Class
 
