@@ -27,8 +27,8 @@ Public Class Form1
 
         Me.Text = Process.GetCurrentProcess().ProcessName
 
-        If (File.Exists(iconFilename)) Then
-            Me.Icon = New Icon(iconFilename)
+        If (File.Exists(dir & "\" & iconFilename)) Then
+            Me.Icon = New Icon(dir & "\" & iconFilename)
         End If
 
 
@@ -94,8 +94,12 @@ Public Class Form1
                 End If
             Next
 
-            ' Dictionary.Add throws if two headers share the same trimmed name.
-            categories.Add(categoryName, quickList)
+            ' A repeated header adds its snippets to the category of the same trimmed name.
+            If categories.ContainsKey(categoryName) Then
+                categories(categoryName).AddRange(quickList)
+            Else
+                categories.Add(categoryName, quickList)
+            End If
         Next
     End Sub
     Private Sub UpdateListBox1()

@@ -165,14 +165,19 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub AnIconInTheWorkingFolderBecomesTheWindowIcon()
-        Using stream = File.Create("Quick3.Tests.ico")
+    Public Sub AnIconBesideTheExeBecomesTheWindowIcon()
+        Dim iconPath = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "Quick3.Tests.ico")
+        Using stream = File.Create(iconPath)
             SystemIcons.Application.Save(stream)
         End Using
+        ' Started from another folder, the icon is still found beside the exe.
+        Dim workingFolder = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.GetTempPath())
         Try
             Assert.Equal(32, Open(Sample).Icon.Width)
         Finally
-            File.Delete("Quick3.Tests.ico")
+            Directory.SetCurrentDirectory(workingFolder)
+            File.Delete(iconPath)
         End Try
     End Sub
 
