@@ -195,7 +195,7 @@ Public Class Form1
         Dim selectedCategory As String = ListBox1.SelectedItem.ToString()
         Dim snippets As List(Of Quick) = categories(selectedCategory)
 
-        Dim filteredSnippets As New List(Of Quick)
+        Dim filteredSnippets As List(Of Quick)
 
         If String.IsNullOrEmpty(searchText) Then
             filteredSnippets = snippets
@@ -210,8 +210,7 @@ Public Class Form1
 
         If filteredSnippets.Any() Then
             ListBox2.SelectedIndex = 0
-            Dim firstSnippet As String = filteredSnippets(0).Snippet
-            UpdateRichTextBox2(firstSnippet)
+            UpdateRichTextBox2(filteredSnippets(0).Snippet)
         Else
             UpdateRichTextBox2("")
         End If
